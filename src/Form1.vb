@@ -1,0 +1,288 @@
+Imports System
+Imports System.Collections.Generic
+Imports System.Net
+Imports System.IO
+Imports System.Threading
+Imports System.Diagnostics
+Imports System.Windows.Forms
+Imports Video_Downloader_DLL
+
+Public Class Form1
+
+    Dim fs As FileStream
+
+    Private WithEvents httpRequest As HttpWebRequest
+
+    Private WithEvents httpResponse As HttpWebResponse
+
+    Private WithEvents receivedStream As Stream
+
+    Public WithEvents dlth As Thread
+
+    ''' <summary>
+    ''' This first thread is never started. It only gives IsAlive and Abort a target before the
+    ''' first download, and IsAlive is False until Start.
+    ''' </summary>
+    Dim downLoadThread As New System.Threading.Thread(AddressOf DownLoad)
+    Dim tts As String
+    Dim tnm As String
+    Dim url As String
+    Dim ext As String
+    Dim ifn As String
+    Dim sp As String
+    Dim sn As String
+    Dim flnm As String
+    Dim downloadmaker As New Video_Downloader_DLL.VideoDownloader
+
+    ''' <summary>
+    ''' Replaces each character Windows rejects in file names with an underscore, so "a/b:c" becomes
+    ''' "a_b_c". A null title gives an empty name.
+    ''' </summary>
+    Private Function TitleToFileName(ByVal title As String) As String
+        Dim invalid As Char() = Path.GetInvalidFileNameChars()
+        Dim chars As Char() = If(title, "").ToCharArray()
+        For i As Integer = 0 To chars.Length - 1
+            If Array.IndexOf(invalid, chars(i)) >= 0 Then chars(i) = "_"c
+        Next
+        Return New String(chars)
+    End Function
+
+    Private Function GetFileSize(ByVal MyFilePath As String) As Long
+        Dim MyFileInfo As IO.FileInfo
+        MyFileInfo = New IO.FileInfo(MyFilePath)
+        GetFileSize = MyFileInfo.Length
+    End Function
+
+    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If downLoadThread.IsAlive = True Then
+            downLoadThread.Abort()
+        End If
+    End Sub
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If downLoadThread.IsAlive = True Then
+            downLoadThread.Abort()
+        End If
+    End Sub
+
+
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        txtlc.Text = fbd.SelectedPath
+        txtclc.Text = fbd2.SelectedPath
+        LinkLabel1.Links.Add(0, 20)
+        Button2.Enabled = False
+    End Sub
+
+
+    Public Sub lgn()
+        Dim str1 As String
+        str1 = ""
+        Dim str2 As String
+        str2 = ""
+        If TextBox2.Text = Nothing Then
+            MsgBox("URL needed")
+        Else
+            downloadmaker.MakeDownloadURL(TextBox2.Text, str1, "", 0)
+            downloadmaker.GetVideoTitle(TextBox2.Text, str2)
+            tnm = str2
+            TextBox1.Text = str1
+            txttt.Text = tnm
+        End If
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A finished thread cannot be restarted, so every click builds a new one.
+        downLoadThread = New System.Threading.Thread(AddressOf DownLoad)
+        downLoadThread.Start()
+    End Sub
+
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        ' Abort raises ThreadAbortException inside DownLoad. Its Finally then closes the file,
+        ' leaving the partial bytes on disk for a later resume.
+        downLoadThread.Abort()
+
+    End Sub
+    ''' <summary>
+    ''' Output keeps the downloaded file's base name with the chosen extension, and -y overwrites an
+    ''' existing output. Both paths are wrapped in quotes so folders with spaces work.
+    ''' </summary>
+    Public Sub cvpr()
+
+        Dim cvsn As String
+
+        If cbofmt.Text = "" Then
+            MsgBox("Please select an output format first!!")
+        ElseIf txtlc.Text = "" Then
+            MsgBox("Select conversion output location!")
+        Else
+
+            ext = "." & cbofmt.Text
+            ifn = Path.GetFileNameWithoutExtension(flnm)
+            sp = txtclc.Text
+            If cbofmt.Text = "wmv" Then
+                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & sp & "\" & ifn & ext & Chr(34)
+
+            Else
+                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & sp & "\" & ifn & ext & Chr(34)
+
+            End If
+            sn = cvsn
+            Dim cvps As Process
+            cvps = New Process
+            ' ffmpeg.exe must sit in the application's startup folder.
+            cvps.StartInfo = New ProcessStartInfo(Application.StartupPath & "\" & "ffmpeg.exe", sn)
+            cvps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            cvps.Start()
+            stlabel.Text = "Converting..."
+            cvps.WaitForExit()
+            stlabel.Text = "Conversion Finished."
+
+        End If
+
+    End Sub
+    Public Sub DownLoad()
+
+        Dim str1 As String
+        str1 = ""
+        Dim str2 As String
+        str2 = ""
+        If TextBox2.Text = Nothing Then
+            MsgBox("URL needed")
+        Else
+            downloadmaker.MakeDownloadURL(TextBox2.Text, str1, "", 0)
+            downloadmaker.GetVideoTitle(TextBox2.Text, str2)
+            tnm = str2
+            TextBox1.Text = str1
+            txttt.Text = tnm
+
+            Do
+            Loop Until TextBox1.Text IsNot Nothing
+
+            If TextBox1.Text = Nothing Then
+                MsgBox("This isn't a valid YouTube URL")
+            Else
+
+                Button2.Enabled = True
+                Button1.Enabled = False
+
+
+                url = TextBox1.Text
+                Dim s As String
+                ' The name comes only from the title and always ends in .flv. The same title maps
+                ' to the same path, which is what lets a later run resume it.
+                s = Path.Combine(txtlc.Text, TitleToFileName(tnm) & ".flv")
+                flnm = s
+
+                Dim br As Long
+                If File.Exists(s) = True Then
+
+                    fs = File.OpenWrite(s)
+
+                    br = fs.Length
+                    ' The stream starts at 0, so seeking br from Current lands at the end and new
+                    ' bytes are appended.
+                    fs.Seek(br, SeekOrigin.Current)
+                Else
+                    fs = New FileStream(s, FileMode.Create)
+                    br = 0
+                End If
+                Try
+
+
+                    httpRequest = WebRequest.Create(url)
+
+                    If br > 0 Then
+                        ' Asks the server only for bytes from br onward. Without it the body would
+                        ' restart at zero and repeat data after the existing bytes.
+                        httpRequest.AddRange(CInt(br))
+                    End If
+
+                    httpResponse = httpRequest.GetResponse()
+                    receivedStream = httpResponse.GetResponseStream()
+
+                    ' When resuming, this is the length of the requested range, not of the whole
+                    ' file.
+                    Dim totalDownloadSize As Long = httpResponse.ContentLength
+
+                    ' VB array bounds are upper indexes, so this buffer holds 1025 bytes.
+                    Dim buffer As Byte() = New Byte(1024) {} : Dim iSize As Integer = receivedStream.Read(buffer, 0, buffer.Length)
+
+
+                    ' div is one percent of the total. 5,000,000 bytes gives 50,000, so received /
+                    ' div is a value from 0 to 100 for the bar.
+                    Dim received As Integer = 0 : Dim div As Long = totalDownloadSize / 100
+                    ProgressBar1.Maximum = 100
+                    ProgressBar1.Update()
+                    While iSize > 0
+
+
+                        fs.Write(buffer, 0, iSize) : iSize = receivedStream.Read(buffer, 0, buffer.Length)
+                        received += iSize
+
+                        Dim qq1 As Long
+                        qq1 = received / div
+
+
+                        Label4.Text = "Downloaded: " & received & " bytes. \ " & totalDownloadSize & " bytes."
+                        ProgressBar1.Value = qq1
+                        ProgressBar1.Update()
+
+
+                    End While
+                    MsgBox("Successfully Downloaded the file!")
+                    TextBox2.Text = ""
+                    TextBox1.Text = ""
+                    Button2.Enabled = False
+                    Button1.Enabled = True
+                    If CheckBox1.Checked = True Then
+
+                        ' cvpr blocks in WaitForExit until ffmpeg ends, so it runs on its own
+                        ' thread.
+                        dlth = New System.Threading.Thread(AddressOf cvpr)
+                        dlth.Start()
+                    End If
+
+
+                Finally
+
+                    ' Runs on success, on error and on Abort.
+                    fs.Close() : receivedStream.Close()
+
+
+                End Try
+            End If
+        End If
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        lgn()
+    End Sub
+
+
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+            txtlc.Text = fbd.SelectedPath
+
+        End If
+
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        If fbd2.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+            txtclc.Text = fbd2.SelectedPath
+
+        End If
+
+    End Sub
+
+
+    Private Sub LinkLabel1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkLabel1.Click
+        Dim Ppp As New Process
+        Ppp = Process.Start("www.videodownloads.example")
+    End Sub
+
+End Class

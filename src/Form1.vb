@@ -224,9 +224,7 @@ Public Class Form1
                         qq1 = received / div
 
 
-                        Label4.Text = "Downloaded: " & received & " bytes. \ " & totalDownloadSize & " bytes."
-                        ProgressBar1.Value = qq1
-                        ProgressBar1.Update()
+                        Me.Invoke(New Action(Of Integer, Long, Long)(AddressOf ShowProgress), received, totalDownloadSize, qq1)
 
 
                     End While
@@ -253,6 +251,13 @@ Public Class Form1
                 End Try
             End If
         End If
+    End Sub
+
+    ' The window's controls are written on the window's own thread, not on the download thread.
+    Private Sub ShowProgress(ByVal received As Integer, ByVal totalDownloadSize As Long, ByVal qq1 As Long)
+        Label4.Text = "Downloaded: " & received & " bytes. \ " & totalDownloadSize & " bytes."
+        ProgressBar1.Value = qq1
+        ProgressBar1.Update()
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click

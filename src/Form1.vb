@@ -113,7 +113,7 @@ Public Class Form1
 
         If cbofmt.Text = "" Then
             MsgBox("Please select an output format first!!")
-        ElseIf txtlc.Text = "" Then
+        ElseIf txtclc.Text = "" Then
             MsgBox("Select conversion output location!")
         Else
 
@@ -121,10 +121,10 @@ Public Class Form1
             ifn = Path.GetFileNameWithoutExtension(flnm)
             sp = txtclc.Text
             If cbofmt.Text = "wmv" Then
-                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & sp & "\" & ifn & ext & Chr(34)
+                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(sp, ifn & ext) & Chr(34)
 
             Else
-                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & sp & "\" & ifn & ext & Chr(34)
+                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & Path.Combine(sp, ifn & ext) & Chr(34)
 
             End If
             sn = cvsn

@@ -17,7 +17,7 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub DownloadsTheVideoUnderItsTitle()
-        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", 300000))
+        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(300000)))
         Assert.Equal("Successfully Downloaded the file!", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
         Assert.Equal("Live/Studio", window.Text("txttt"))
@@ -31,7 +31,7 @@ Public Class DownloadTests
     Public Sub SaysWhatIsMissing()
         StartDownload("")
         Assert.Equal("URL needed", Window.TakeMessage())
-        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", 1000).Replace("live", "gone"))
+        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(1000)).Replace("live", "gone"))
         Assert.Equal("This isn't a valid YouTube URL", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
         Assert.Empty(Directory.GetFiles(target))
@@ -39,7 +39,7 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub ResumesAPartialFile()
-        Dim url As String = site.Add("live", "Live/Studio", 300000)
+        Dim url As String = site.Add("live", "Live/Studio", Site.RandomBytes(300000))
         File.WriteAllBytes(Path.Combine(target, "Live_Studio.flv"), site.Video("live").Take(100000).ToArray())
         Dim saved As String = StartDownload(url)
         Assert.Equal("Successfully Downloaded the file!", Window.TakeMessage())
@@ -53,7 +53,7 @@ Public Class DownloadTests
     <InlineData("abort")>
     <InlineData("close")>
     Public Sub StopsDuringTheDownload(ByVal how As String)
-        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", 50000000))
+        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(50000000)))
         Dim deadline As Date = Date.Now.AddSeconds(30)
         Do While window.Text("Label4") = "Downloaded: " AndAlso Date.Now < deadline
             Threading.Thread.Sleep(20)
@@ -68,7 +68,7 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub LgnFetchesTheLinkAndTitle()
-        window.Text("TextBox2") = site.Add("live", "Live/Studio", 1000)
+        window.Text("TextBox2") = site.Add("live", "Live/Studio", Site.RandomBytes(1000))
         window.OnWindow(Sub() window.Form.lgn())
         Assert.EndsWith("/video/live", window.Text("TextBox1"))
         Assert.Equal("Live/Studio", window.Text("txttt"))

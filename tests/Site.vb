@@ -21,13 +21,17 @@ Public Class Site
         server.StandardOutput.ReadLine()
     End Sub
 
-    ' Puts a video of the given size and title on the site and returns its page's address.
-    Public Function Add(ByVal id As String, ByVal title As String, ByVal size As Integer) As String
-        Dim bytes(size - 1) As Byte
-        Call New Random(size).NextBytes(bytes)
+    ' Puts a video with the given title on the site and returns its page's address.
+    Public Function Add(ByVal id As String, ByVal title As String, ByVal bytes As Byte()) As String
         File.WriteAllBytes(Path.Combine(Folder, id & ".flv"), bytes)
         File.WriteAllText(Path.Combine(Folder, id & ".title"), title)
         Return "http://127.0.0.1:" & port & "/watch?v=" & id
+    End Function
+
+    Public Shared Function RandomBytes(ByVal size As Integer) As Byte()
+        Dim bytes(size - 1) As Byte
+        Call New Random(size).NextBytes(bytes)
+        Return bytes
     End Function
 
     Public Function Video(ByVal id As String) As Byte()

@@ -2,10 +2,8 @@ Imports System.IO
 Imports Xunit
 
 Public Class ConvertTests
-    Implements IDisposable
+    Inherits WithSite
 
-    Private ReadOnly site As New Site()
-    Private ReadOnly window As New Window()
     Private ReadOnly output As String = Directory.CreateDirectory(Path.Combine(site.Folder, "converted")).FullName
 
     ' Downloads a small real FLV titled title with convert ticked, and returns the conversion's message, if any.
@@ -58,10 +56,5 @@ Public Class ConvertTests
         Assert.Equal("Please select an output format first!!", DownloadAndConvert("First", Nothing, output))
         Assert.Empty(Directory.GetFiles(output))
         Assert.Equal("Select conversion output location!", DownloadAndConvert("Second", "avi", ""))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        window.Dispose()
-        site.Dispose()
     End Sub
 End Class

@@ -2,10 +2,8 @@ Imports System.IO
 Imports Xunit
 
 Public Class DownloadTests
-    Implements IDisposable
+    Inherits WithSite
 
-    Private ReadOnly site As New Site()
-    Private ReadOnly window As New Window()
     Private ReadOnly target As String = Directory.CreateDirectory(Path.Combine(site.Folder, "downloads")).FullName
 
     Private Function StartDownload(ByVal url As String) As String
@@ -75,10 +73,5 @@ Public Class DownloadTests
         window.Text("TextBox2") = ""
         window.Form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf window.Form.lgn))
         Assert.Equal("URL needed", Window.TakeMessage())
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        window.Dispose()
-        site.Dispose()
     End Sub
 End Class

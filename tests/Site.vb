@@ -44,3 +44,16 @@ Public Class Site
         Directory.Delete(Folder, True)
     End Sub
 End Class
+
+' A window of Form1 beside a stand-in site, for the tests that download.
+Public MustInherit Class WithSite
+    Implements IDisposable
+
+    Protected ReadOnly site As New Site()
+    Protected ReadOnly window As New Window()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        window.Dispose()
+        site.Dispose()
+    End Sub
+End Class

@@ -123,7 +123,7 @@ Partial Class Form1
         '
         'sfd
         '
-        Me.sfd.Filter = """FLV Videos|*.flv"""
+        Me.sfd.Filter = "FLV Videos|*.flv"
         '
         'Label3
         '

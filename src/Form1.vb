@@ -91,7 +91,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' A finished thread cannot be restarted, so every click builds a new one.
+        ' A finished thread cannot be restarted, so every click builds a new one. A click while a
+        ' download runs is ignored, as two downloads would share fs and the file.
+        If downLoadThread.IsAlive = True Then Exit Sub
         downLoadThread = New System.Threading.Thread(AddressOf DownLoad)
         downLoadThread.Start()
     End Sub
@@ -99,8 +101,10 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Abort raises ThreadAbortException inside DownLoad. Its Finally then closes the file,
-        ' leaving the partial bytes on disk for a later resume.
+        ' leaving the partial bytes on disk for a later resume with Start Download.
         downLoadThread.Abort()
+        Button2.Enabled = False
+        Button1.Enabled = True
 
     End Sub
     ''' <summary>
@@ -111,16 +115,16 @@ Public Class Form1
 
         Dim cvsn As String
 
-        If cbofmt.Text = "" Then
-            MsgBox("Please select an output format first!!")
-        ElseIf txtclc.Text = "" Then
-            MsgBox("Select conversion output location!")
+        If TextOf(cbofmt) = "" Then
+            Me.Invoke(New MethodInvoker(Sub() MsgBox("Please select an output format first!!")))
+        ElseIf TextOf(txtclc) = "" Then
+            Me.Invoke(New MethodInvoker(Sub() MsgBox("Select conversion output location!")))
         Else
 
-            ext = "." & cbofmt.Text
+            ext = "." & TextOf(cbofmt)
             ifn = Path.GetFileNameWithoutExtension(flnm)
-            sp = txtclc.Text
-            If cbofmt.Text = "wmv" Then
+            sp = TextOf(txtclc)
+            If TextOf(cbofmt) = "wmv" Then
                 cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(sp, ifn & ext) & Chr(34)
 
             Else
@@ -134,9 +138,9 @@ Public Class Form1
             cvps.StartInfo = New ProcessStartInfo(Application.StartupPath & "\" & "ffmpeg.exe", sn)
             cvps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             cvps.Start()
-            stlabel.Text = "Converting..."
+            Me.Invoke(New MethodInvoker(Sub() stlabel.Text = "Converting..."))
             cvps.WaitForExit()
-            stlabel.Text = "Conversion Finished."
+            Me.Invoke(New MethodInvoker(Sub() stlabel.Text = "Conversion Finished."))
 
         End If
 
@@ -147,31 +151,31 @@ Public Class Form1
         str1 = ""
         Dim str2 As String
         str2 = ""
-        If TextBox2.Text = Nothing Then
-            MsgBox("URL needed")
+        If TextOf(TextBox2) = Nothing Then
+            Me.Invoke(New MethodInvoker(Sub() MsgBox("URL needed")))
         Else
-            downloadmaker.MakeDownloadURL(TextBox2.Text, str1, "", 0)
-            downloadmaker.GetVideoTitle(TextBox2.Text, str2)
+            downloadmaker.MakeDownloadURL(TextOf(TextBox2), str1, "", 0)
+            downloadmaker.GetVideoTitle(TextOf(TextBox2), str2)
             tnm = str2
-            TextBox1.Text = str1
-            txttt.Text = tnm
+            Me.Invoke(New MethodInvoker(Sub() TextBox1.Text = str1))
+            Me.Invoke(New MethodInvoker(Sub() txttt.Text = tnm))
 
             Do
-            Loop Until TextBox1.Text IsNot Nothing
+            Loop Until TextOf(TextBox1) IsNot Nothing
 
-            If TextBox1.Text = Nothing Then
-                MsgBox("This isn't a valid YouTube URL")
+            If TextOf(TextBox1) = Nothing Then
+                Me.Invoke(New MethodInvoker(Sub() MsgBox("This isn't a valid YouTube URL")))
             Else
 
-                Button2.Enabled = True
-                Button1.Enabled = False
+                Me.Invoke(New MethodInvoker(Sub() Button2.Enabled = True))
+                Me.Invoke(New MethodInvoker(Sub() Button1.Enabled = False))
 
 
-                url = TextBox1.Text
+                url = TextOf(TextBox1)
                 Dim s As String
                 ' The name comes only from the title and always ends in .flv. The same title maps
                 ' to the same path, which is what lets a later run resume it.
-                s = Path.Combine(txtlc.Text, TitleToFileName(tnm) & ".flv")
+                s = Path.Combine(TextOf(txtlc), TitleToFileName(tnm) & ".flv")
                 flnm = s
 
                 Dim br As Long
@@ -200,6 +204,8 @@ Public Class Form1
 
                     httpResponse = httpRequest.GetResponse()
                     receivedStream = httpResponse.GetResponseStream()
+                    ' A server that ignores the range sends the whole file (200, not 206) from byte 0.
+                    If httpResponse.StatusCode = HttpStatusCode.OK Then fs.SetLength(0)
 
                     ' When resuming, this is the length of the requested range, not of the whole
                     ' file.
@@ -210,10 +216,10 @@ Public Class Form1
 
 
                     ' div is one percent of the total. 5,000,000 bytes gives 50,000, so received /
-                    ' div is a value from 0 to 100 for the bar.
-                    Dim received As Integer = 0 : Dim div As Long = totalDownloadSize / 100
-                    ProgressBar1.Maximum = 100
-                    ProgressBar1.Update()
+                    ' div is a value from 0 to 100 for the bar. With no length given (-1), it stays at 0.
+                    Dim received As Integer = iSize : Dim div As Double = totalDownloadSize / 100
+                    Me.Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = 100))
+                    Me.Invoke(New MethodInvoker(AddressOf ProgressBar1.Update))
                     While iSize > 0
 
 
@@ -221,18 +227,19 @@ Public Class Form1
                         received += iSize
 
                         Dim qq1 As Long
-                        qq1 = received / div
+                        qq1 = If(div > 0, received / div, 0)
 
 
                         Me.Invoke(New Action(Of Integer, Long, Long)(AddressOf ShowProgress), received, totalDownloadSize, qq1)
 
 
                     End While
-                    MsgBox("Successfully Downloaded the file!")
-                    TextBox2.Text = ""
-                    TextBox1.Text = ""
-                    Button2.Enabled = False
-                    Button1.Enabled = True
+                    If received < totalDownloadSize Then Throw New IOException("The connection closed before the whole file arrived.")
+                    Me.Invoke(New MethodInvoker(Sub() MsgBox("Successfully Downloaded the file!")))
+                    Me.Invoke(New MethodInvoker(Sub() TextBox2.Text = ""))
+                    Me.Invoke(New MethodInvoker(Sub() TextBox1.Text = ""))
+                    Me.Invoke(New MethodInvoker(Sub() Button2.Enabled = False))
+                    Me.Invoke(New MethodInvoker(Sub() Button1.Enabled = True))
                     If CheckBox1.Checked = True Then
 
                         ' cvpr blocks in WaitForExit until ffmpeg ends, so it runs on its own
@@ -242,10 +249,16 @@ Public Class Form1
                     End If
 
 
+                Catch ex As Exception When TypeOf ex Is WebException OrElse TypeOf ex Is IOException
+                    ' A refused, broken or cut-off request. The bytes so far stay for a later resume.
+                    Me.Invoke(New MethodInvoker(Sub() MsgBox(ex.Message)))
+                    Me.Invoke(New MethodInvoker(Sub() Button2.Enabled = False))
+                    Me.Invoke(New MethodInvoker(Sub() Button1.Enabled = True))
                 Finally
 
-                    ' Runs on success, on error and on Abort.
-                    fs.Close() : receivedStream.Close()
+                    ' Runs on success, on error and on Abort. receivedStream is Nothing when the
+                    ' first request fails.
+                    fs.Close() : If receivedStream IsNot Nothing Then receivedStream.Close()
 
 
                 End Try
@@ -253,7 +266,12 @@ Public Class Form1
         End If
     End Sub
 
-    ' The window's controls are written on the window's own thread, not on the download thread.
+    ' The window's controls are read and written on the window's own thread, not on the download
+    ' or convert thread.
+    Private Function TextOf(ByVal box As Control) As String
+        Return Me.Invoke(New Func(Of String)(Function() box.Text))
+    End Function
+
     Private Sub ShowProgress(ByVal received As Integer, ByVal totalDownloadSize As Long, ByVal qq1 As Long)
         Label4.Text = "Downloaded: " & received & " bytes. \ " & totalDownloadSize & " bytes."
         ProgressBar1.Value = qq1

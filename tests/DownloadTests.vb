@@ -13,9 +13,13 @@ Public Class DownloadTests
         Return Path.Combine(target, "Live_Studio.flv")
     End Function
 
-    <Fact>
-    Public Sub DownloadsTheVideoUnderItsTitle()
-        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(300000)))
+    ' A video under 50 bytes has no whole percent for the bar. A second click while the download runs is ignored.
+    <Theory>
+    <InlineData(300000)>
+    <InlineData(40)>
+    Public Sub DownloadsTheVideoUnderItsTitle(ByVal size As Integer)
+        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(size)))
+        window.Click("Button1")
         Assert.Equal("Successfully Downloaded the file!", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
         Assert.Equal("Live/Studio", window.Text("txttt"))
@@ -29,6 +33,7 @@ Public Class DownloadTests
     Public Sub SaysWhatIsMissing()
         StartDownload("")
         Assert.Equal("URL needed", Window.TakeMessage())
+        Assert.True(window.DownloadThread().Join(30000))
         Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(1000)).Replace("live", "gone"))
         Assert.Equal("This isn't a valid YouTube URL", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
@@ -44,20 +49,30 @@ Public Class DownloadTests
         Assert.True(window.DownloadThread().Join(30000))
         Assert.EndsWith("\ 200000 bytes.", window.Text("Label4"))
         Assert.Equal(site.Video("live"), File.ReadAllBytes(saved))
+        StartDownload(url)
+        Assert.Contains("(416)", Window.TakeMessage())
+        Assert.True(window.DownloadThread().Join(30000))
+        Assert.True(window.Control("Button1").Enabled)
+        Assert.Equal(site.Video("live"), File.ReadAllBytes(saved))
     End Sub
 
     ' Starts a long download, waits for its first bytes, stops it as given and checks the partial file.
     <Theory>
     <InlineData("abort")>
     <InlineData("close")>
+    <InlineData("drop")>
     Public Sub StopsDuringTheDownload(ByVal how As String)
         Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(50000000)))
         Dim deadline As Date = Date.Now.AddSeconds(30)
         Do While window.Text("Label4") = "Downloaded: " AndAlso Date.Now < deadline
             Threading.Thread.Sleep(20)
         Loop
-        If how = "abort" Then window.Click("Button2") Else window.OnWindow(Sub() window.Form.Close())
+        If how = "abort" Then window.Click("Button2")
+        If how = "close" Then window.OnWindow(Sub() window.Form.Close())
+        If how = "drop" Then site.Server.Kill()
+        If how = "drop" Then Assert.Equal("The connection closed before the whole file arrived.", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
+        If how <> "close" Then Assert.True(window.Control("Button1").Enabled)
         Using left As New FileStream(saved, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
             Assert.InRange(left.Length, 1, 50000000 - 1)
         End Using
@@ -71,7 +86,8 @@ Public Class DownloadTests
         Assert.EndsWith("/video/live", window.Text("TextBox1"))
         Assert.Equal("Live/Studio", window.Text("txttt"))
         window.Text("TextBox2") = ""
-        window.Form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf window.Form.lgn))
+        Dim lgn As IAsyncResult = window.Form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf window.Form.lgn))
         Assert.Equal("URL needed", Window.TakeMessage())
+        window.Form.EndInvoke(lgn)
     End Sub
 End Class

@@ -8,7 +8,7 @@ Public Class Site
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly port As Integer
-    Private ReadOnly server As Process
+    Public ReadOnly Server As Process
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
@@ -17,8 +17,8 @@ Public Class Site
         port = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
         Dim stubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "stubs.exe")
-        server = Process.Start(New ProcessStartInfo("mono", """" & stubs & """ """ & Folder & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        server.StandardOutput.ReadLine()
+        Server = Process.Start(New ProcessStartInfo("mono", """" & stubs & """ """ & Folder & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Server.StandardOutput.ReadLine()
     End Sub
 
     ' Puts a video with the given title on the site and returns its page's address.
@@ -39,8 +39,8 @@ Public Class Site
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        server.Kill()
-        server.WaitForExit(10000)
+        If Not Server.HasExited Then Server.Kill()
+        Server.WaitForExit(10000)
         Directory.Delete(Folder, True)
     End Sub
 End Class

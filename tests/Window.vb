@@ -10,12 +10,19 @@ Public Class Window
     Implements IDisposable
 
     Public Form As Form1
+    ' The names of the window and controls whose text or Enabled changed on another thread than the window's.
+    Public ReadOnly OffThread As New Concurrent.ConcurrentQueue(Of String)
     Private ReadOnly windowThread As Thread
 
     Public Sub New()
         Dim shown As New ManualResetEvent(False)
         windowThread = New Thread(Sub()
                                       Form = New Form1()
+                                      For Each watched As Control In Form.Controls.Cast(Of Control)().Concat({Form})
+                                          Dim note As EventHandler = Sub() If watched.InvokeRequired Then OffThread.Enqueue(watched.Name)
+                                          AddHandler watched.TextChanged, note
+                                          AddHandler watched.EnabledChanged, note
+                                      Next
                                       AddHandler Form.Shown, Sub() shown.Set()
                                       Application.Run(Form)
                                   End Sub)
@@ -81,5 +88,6 @@ Public Class Window
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form.IsHandleCreated Then OnWindow(Sub() Form.Close())
         Assert.True(windowThread.Join(30000), "the window did not close")
+        Assert.Empty(OffThread)
     End Sub
 End Class

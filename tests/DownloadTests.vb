@@ -69,8 +69,10 @@ Public Class DownloadTests
         Loop
         If how = "abort" Then window.Click("Button2")
         If how = "close" Then window.OnWindow(Sub() window.Form.Close())
-        If how = "drop" Then site.Server.Kill()
-        If how = "drop" Then Assert.Equal("The connection closed before the whole file arrived.", Window.TakeMessage())
+        If how = "drop" Then
+            site.Server.Kill()
+            Assert.Equal("The connection closed before the whole file arrived.", Window.TakeMessage())
+        End If
         Assert.True(window.DownloadThread().Join(30000))
         If how <> "close" Then Assert.True(window.Control("Button1").Enabled)
         Using left As New FileStream(saved, FileMode.Open, FileAccess.ReadWrite, FileShare.None)

@@ -17,7 +17,7 @@ Public Class Form1
 
     Private WithEvents receivedStream As Stream
 
-    Public WithEvents dlth As Thread
+    Public WithEvents convertThread As Thread
 
     ''' <summary>
     ''' This first thread is never started. It only gives IsAlive and Abort a target before the
@@ -25,12 +25,11 @@ Public Class Form1
     ''' </summary>
     Dim downLoadThread As New System.Threading.Thread(AddressOf DownLoad)
     Dim tts As String
-    Dim tnm As String
+    Dim videoTitle As String
     Dim url As String
     Dim ext As String
-    Dim ifn As String
-    Dim sp As String
-    Dim sn As String
+    Dim inputName As String
+    Dim outputFolder As String
     Dim flnm As String
     Dim downloadmaker As New Video_Downloader_DLL.VideoDownloader
 
@@ -74,19 +73,19 @@ Public Class Form1
     End Sub
 
 
-    Public Sub lgn()
-        Dim str1 As String
-        str1 = ""
-        Dim str2 As String
-        str2 = ""
+    Public Sub GenerateLink()
+        Dim link As String
+        link = ""
+        Dim title As String
+        title = ""
         If TextBox2.Text = Nothing Then
             MsgBox("URL needed")
         Else
-            downloadmaker.MakeDownloadURL(TextBox2.Text, str1, "", 0)
-            downloadmaker.GetVideoTitle(TextBox2.Text, str2)
-            tnm = str2
-            TextBox1.Text = str1
-            txttt.Text = tnm
+            downloadmaker.MakeDownloadURL(TextBox2.Text, link, "", 0)
+            downloadmaker.GetVideoTitle(TextBox2.Text, title)
+            videoTitle = title
+            TextBox1.Text = link
+            txttt.Text = videoTitle
         End If
     End Sub
 
@@ -111,9 +110,9 @@ Public Class Form1
     ''' Output keeps the downloaded file's base name with the chosen extension, and -y overwrites an
     ''' existing output. Both paths are wrapped in quotes so folders with spaces work.
     ''' </summary>
-    Public Sub cvpr()
+    Public Sub ConvertVideo()
 
-        Dim cvsn As String
+        Dim arguments As String
 
         If TextOf(cbofmt) = "" Then
             Me.Invoke(New MethodInvoker(Sub() MsgBox("Please select an output format first!!")))
@@ -122,24 +121,23 @@ Public Class Form1
         Else
 
             ext = "." & TextOf(cbofmt)
-            ifn = Path.GetFileNameWithoutExtension(flnm)
-            sp = TextOf(txtclc)
+            inputName = Path.GetFileNameWithoutExtension(flnm)
+            outputFolder = TextOf(txtclc)
             If TextOf(cbofmt) = "wmv" Then
-                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(sp, ifn & ext) & Chr(34)
+                arguments = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
 
             Else
-                cvsn = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & Path.Combine(sp, ifn & ext) & Chr(34)
+                arguments = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
 
             End If
-            sn = cvsn
-            Dim cvps As Process
-            cvps = New Process
+            Dim ffmpeg As Process
+            ffmpeg = New Process
             ' ffmpeg.exe must sit in the application's startup folder.
-            cvps.StartInfo = New ProcessStartInfo(Application.StartupPath & "\" & "ffmpeg.exe", sn)
-            cvps.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            cvps.Start()
+            ffmpeg.StartInfo = New ProcessStartInfo(Application.StartupPath & "\" & "ffmpeg.exe", arguments)
+            ffmpeg.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+            ffmpeg.Start()
             Me.Invoke(New MethodInvoker(Sub() stlabel.Text = "Converting..."))
-            cvps.WaitForExit()
+            ffmpeg.WaitForExit()
             Me.Invoke(New MethodInvoker(Sub() stlabel.Text = "Conversion Finished."))
 
         End If
@@ -147,18 +145,18 @@ Public Class Form1
     End Sub
     Public Sub DownLoad()
 
-        Dim str1 As String
-        str1 = ""
-        Dim str2 As String
-        str2 = ""
+        Dim link As String
+        link = ""
+        Dim title As String
+        title = ""
         If TextOf(TextBox2) = Nothing Then
             Me.Invoke(New MethodInvoker(Sub() MsgBox("URL needed")))
         Else
-            downloadmaker.MakeDownloadURL(TextOf(TextBox2), str1, "", 0)
-            downloadmaker.GetVideoTitle(TextOf(TextBox2), str2)
-            tnm = str2
-            Me.Invoke(New MethodInvoker(Sub() TextBox1.Text = str1))
-            Me.Invoke(New MethodInvoker(Sub() txttt.Text = tnm))
+            downloadmaker.MakeDownloadURL(TextOf(TextBox2), link, "", 0)
+            downloadmaker.GetVideoTitle(TextOf(TextBox2), title)
+            videoTitle = title
+            Me.Invoke(New MethodInvoker(Sub() TextBox1.Text = link))
+            Me.Invoke(New MethodInvoker(Sub() txttt.Text = videoTitle))
 
             Do
             Loop Until TextOf(TextBox1) IsNot Nothing
@@ -175,7 +173,7 @@ Public Class Form1
                 Dim s As String
                 ' The name comes only from the title and always ends in .flv. The same title maps
                 ' to the same path, which is what lets a later run resume it.
-                s = Path.Combine(TextOf(txtlc), TitleToFileName(tnm) & ".flv")
+                s = Path.Combine(TextOf(txtlc), TitleToFileName(videoTitle) & ".flv")
                 flnm = s
 
                 Dim br As Long
@@ -242,10 +240,10 @@ Public Class Form1
                     Me.Invoke(New MethodInvoker(Sub() Button1.Enabled = True))
                     If CheckBox1.Checked = True Then
 
-                        ' cvpr blocks in WaitForExit until ffmpeg ends, so it runs on its own
+                        ' ConvertVideo blocks in WaitForExit until ffmpeg ends, so it runs on its own
                         ' thread.
-                        dlth = New System.Threading.Thread(AddressOf cvpr)
-                        dlth.Start()
+                        convertThread = New System.Threading.Thread(AddressOf ConvertVideo)
+                        convertThread.Start()
                     End If
 
 
@@ -279,7 +277,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        lgn()
+        GenerateLink()
     End Sub
 
 

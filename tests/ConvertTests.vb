@@ -22,7 +22,7 @@ Public Class ConvertTests
         Assert.True(window.DownloadThread().Join(30000))
         Dim message As String = Nothing
         If format Is Nothing OrElse saveTo = "" Then message = Window.TakeMessage()
-        Assert.True(window.Form.dlth.Join(60000))
+        Assert.True(window.Form.convertThread.Join(60000))
         Return message
     End Function
 

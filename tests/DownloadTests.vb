@@ -82,14 +82,14 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
-    Public Sub LgnFetchesTheLinkAndTitle()
+    Public Sub GenerateLinkFetchesTheLinkAndTitle()
         window.Text("TextBox2") = site.Add("live", "Live/Studio", Site.RandomBytes(1000))
-        window.OnWindow(Sub() window.Form.lgn())
+        window.OnWindow(Sub() window.Form.GenerateLink())
         Assert.EndsWith("/video/live", window.Text("TextBox1"))
         Assert.Equal("Live/Studio", window.Text("txttt"))
         window.Text("TextBox2") = ""
-        Dim lgn As IAsyncResult = window.Form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf window.Form.lgn))
+        Dim pending As IAsyncResult = window.Form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf window.Form.GenerateLink))
         Assert.Equal("URL needed", Window.TakeMessage())
-        window.Form.EndInvoke(lgn)
+        window.Form.EndInvoke(pending)
     End Sub
 End Class

@@ -30,7 +30,7 @@ Public Class Form1
     Dim ext As String
     Dim inputName As String
     Dim outputFolder As String
-    Dim flnm As String
+    Dim downloadedFile As String
     Dim downloadmaker As New Video_Downloader_DLL.VideoDownloader
 
     ''' <summary>
@@ -121,13 +121,13 @@ Public Class Form1
         Else
 
             ext = "." & TextOf(cbofmt)
-            inputName = Path.GetFileNameWithoutExtension(flnm)
+            inputName = Path.GetFileNameWithoutExtension(downloadedFile)
             outputFolder = TextOf(txtclc)
             If TextOf(cbofmt) = "wmv" Then
-                arguments = "  -i " & Chr(34) & flnm & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
+                arguments = "  -i " & Chr(34) & downloadedFile & Chr(34) & " -vcodec wmv2  -acodec wmav2 -b 1000k -ab 160k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
 
             Else
-                arguments = "  -i " & Chr(34) & flnm & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
+                arguments = "  -i " & Chr(34) & downloadedFile & Chr(34) & " -b 1000k -ab 320k -r 25   -y  " & Chr(34) & Path.Combine(outputFolder, inputName & ext) & Chr(34)
 
             End If
             Dim ffmpeg As Process
@@ -170,34 +170,32 @@ Public Class Form1
 
 
                 url = TextOf(TextBox1)
-                Dim s As String
                 ' The name comes only from the title and always ends in .flv. The same title maps
                 ' to the same path, which is what lets a later run resume it.
-                s = Path.Combine(TextOf(txtlc), TitleToFileName(videoTitle) & ".flv")
-                flnm = s
+                downloadedFile = Path.Combine(TextOf(txtlc), TitleToFileName(videoTitle) & ".flv")
 
-                Dim br As Long
-                If File.Exists(s) = True Then
+                Dim existingLength As Long
+                If File.Exists(downloadedFile) = True Then
 
-                    fs = File.OpenWrite(s)
+                    fs = File.OpenWrite(downloadedFile)
 
-                    br = fs.Length
-                    ' The stream starts at 0, so seeking br from Current lands at the end and new
-                    ' bytes are appended.
-                    fs.Seek(br, SeekOrigin.Current)
+                    existingLength = fs.Length
+                    ' The stream starts at 0, so seeking existingLength from Current lands at the
+                    ' end and new bytes are appended.
+                    fs.Seek(existingLength, SeekOrigin.Current)
                 Else
-                    fs = New FileStream(s, FileMode.Create)
-                    br = 0
+                    fs = New FileStream(downloadedFile, FileMode.Create)
+                    existingLength = 0
                 End If
                 Try
 
 
                     httpRequest = WebRequest.Create(url)
 
-                    If br > 0 Then
-                        ' Asks the server only for bytes from br onward. Without it the body would
-                        ' restart at zero and repeat data after the existing bytes.
-                        httpRequest.AddRange(CInt(br))
+                    If existingLength > 0 Then
+                        ' Asks the server only for bytes from existingLength onward. Without it the
+                        ' body would restart at zero and repeat data after the existing bytes.
+                        httpRequest.AddRange(existingLength)
                     End If
 
                     httpResponse = httpRequest.GetResponse()
@@ -224,11 +222,11 @@ Public Class Form1
                         fs.Write(buffer, 0, iSize) : iSize = receivedStream.Read(buffer, 0, buffer.Length)
                         received += iSize
 
-                        Dim qq1 As Long
-                        qq1 = If(div > 0, received / div, 0)
+                        Dim percent As Long
+                        percent = If(div > 0, received / div, 0)
 
 
-                        Me.Invoke(New Action(Of Integer, Long, Long)(AddressOf ShowProgress), received, totalDownloadSize, qq1)
+                        Me.Invoke(New Action(Of Integer, Long, Long)(AddressOf ShowProgress), received, totalDownloadSize, percent)
 
 
                     End While
@@ -270,9 +268,9 @@ Public Class Form1
         Return Me.Invoke(New Func(Of String)(Function() box.Text))
     End Function
 
-    Private Sub ShowProgress(ByVal received As Integer, ByVal totalDownloadSize As Long, ByVal qq1 As Long)
+    Private Sub ShowProgress(ByVal received As Integer, ByVal totalDownloadSize As Long, ByVal percent As Long)
         Label4.Text = "Downloaded: " & received & " bytes. \ " & totalDownloadSize & " bytes."
-        ProgressBar1.Value = qq1
+        ProgressBar1.Value = percent
         ProgressBar1.Update()
     End Sub
 

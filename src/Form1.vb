@@ -300,12 +300,11 @@ Public Class Form1
 
 
     Private Sub LinkLabel1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkLabel1.Click
-        Dim Ppp As New Process
         Try
-            Ppp = Process.Start("www.videodownloads.example")
+            Process.Start("www.videodownloads.example")
         Catch ex As System.ComponentModel.Win32Exception
             ' Mono on Linux hands no address to xdg-open by itself, and xdg-open needs its scheme.
-            Ppp = Process.Start("xdg-open", "http://www.videodownloads.example")
+            Process.Start("xdg-open", "http://www.videodownloads.example")
         End Try
     End Sub
 

@@ -212,7 +212,8 @@ Public Class Form1
 
 
                     ' div is one percent of the total. 5,000,000 bytes gives 50,000, so received /
-                    ' div is a value from 0 to 100 for the bar. With no length given (-1), it stays at 0.
+                    ' div is a value from 0 to 100 for the bar. With no length given (-1), it stays
+                    ' at 0.
                     Dim received As Integer = iSize : Dim div As Double = totalDownloadSize / 100
                     Me.Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = 100))
                     Me.Invoke(New MethodInvoker(AddressOf ProgressBar1.Update))

@@ -34,7 +34,7 @@ Public Class DownloadTests
         StartDownload("")
         Assert.Equal("URL needed", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
-        Dim saved As String = StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(1000)).Replace("live", "gone"))
+        StartDownload(site.Add("live", "Live/Studio", Site.RandomBytes(1000)).Replace("live", "gone"))
         Assert.Equal("This isn't a valid YouTube URL", Window.TakeMessage())
         Assert.True(window.DownloadThread().Join(30000))
         Assert.Empty(Directory.GetFiles(target))
